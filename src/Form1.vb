@@ -107,8 +107,8 @@ Public Class Form1
 
     ''' <summary>
     ''' Copies a tree depth-first: every subfolder is created and copied before the files of the
-    ''' current folder. Names are taken from the text after the last backslash. For example,
-    ''' "\A\B\Maps" gives startPos 5 and Substring(6, 4) = "Maps".
+    ''' current folder. Names are taken from the text after the last directory separator. For
+    ''' example, "\A\B\Maps" on the device gives startPos 4 and Substring(5, 4) = "Maps".
     ''' </summary>
     Private Sub RecursiveCopyFiles(ByVal sourceDir As String, ByVal destDir As String, ByVal fRecursive As Boolean, ByVal overWrite As Boolean)
         ' create '\' terminated version of paths for ease of use later
@@ -127,7 +127,7 @@ Public Class Form1
             Dim startPos As Integer
             For i As Integer = 0 To sourceFolders.GetUpperBound(0)
 
-                startPos = sourceFolders(i).LastIndexOf("\")
+                startPos = sourceFolders(i).LastIndexOf(IO.Path.DirectorySeparatorChar)
                 currentFolder = sourceFolders(i).Substring(startPos + 1, sourceFolders(i).Length - (startPos + 1))
 
                 ' ensure new sub folder exists in destination
@@ -145,7 +145,7 @@ Public Class Form1
         For i As Integer = 0 To sourceFiles.GetUpperBound(0)
 
             ' get the current file name from the source array of full file paths
-            pos = sourceFiles(i).LastIndexOf("\")
+            pos = sourceFiles(i).LastIndexOf(IO.Path.DirectorySeparatorChar)
             currentFile = sourceFiles(i).Substring(pos + 1, sourceFiles(i).Length - (pos + 1))
 
             ' copy the file (fails if file exists and overwrite not set)
@@ -244,7 +244,7 @@ Public Class Form1
             Cursor.Current = Cursors.WaitCursor
             ' The installation's Destinator folder ends up as <target>\Destinator. That is
             ' exactly where restore looks for Destinator.ini.
-            Call RecursiveCopyFiles("DestinatorApps", txtDir.Text, True, True)
+            Call RecursiveCopyFiles("\DestinatorApps", txtDir.Text, True, True)
 
             If File.Exists("\Windows\Startmenü\Destinator.lnk") Then
                 ' The shortcut is stored in the backup root. A restore therefore copies it to
@@ -283,8 +283,10 @@ Public Class Form1
         " ?", MsgBoxStyle.YesNo, "Daten wiederherstellen ?")
         If Antwort = MsgBoxResult.Yes Then
 
-            ' This check uses the path currently in the text box. The copy below uses the path
-            ' re-read from the config file.
+            Dim stream_reader As New StreamReader("\Windows\awswconfig.txt")
+            Me.txtDir.Text = stream_reader.ReadLine
+            stream_reader.Close()
+
             If Not File.Exists(txtDir.Text & "\Destinator\Destinator.ini") Then
                 MsgBox("Zurückkopieren der Dateien nicht möglich, da im eingestellten Zielpfad kein gesicher" & _
                 "tes DestinAtor 6 gefunden wurde. Kontrolliere bitte den Zielpfad. Der Vorgang wird nu" & _
@@ -295,16 +297,12 @@ Public Class Form1
 
             If Not File.Exists("\DestinatorApps\Destinator\Destinator.ini") Then
 
-                Dim stream_reader As New StreamReader("\Windows\awswconfig.txt")
-                Me.txtDir.Text = stream_reader.ReadLine
-                stream_reader.Close()
-
                 Me.lblWarten.Visible = True
                 Me.Refresh()
                 Cursor.Current = Cursors.WaitCursor
                 ' The whole backup root goes back into the installation folder, including the
                 ' Destinator.lnk stored there during backup.
-                Call RecursiveCopyFiles(txtDir.Text, "DestinatorApps", True, True)
+                Call RecursiveCopyFiles(txtDir.Text, "\DestinatorApps", True, True)
                 If File.Exists("\DestinatorApps\Destinator.lnk") Then
                     ' Puts the shortcut back into the Start menu, overwriting any shortcut of
                     ' the same name already there.
