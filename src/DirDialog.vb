@@ -64,6 +64,7 @@ Public Class DirDialog
 
     Private Sub NavigateToDir(ByVal strPath As String)
         Dim sep As String = System.IO.Path.DirectorySeparatorChar
+        strPath = strPath.Replace("\", sep)
         ' A trailing separator is removed so that Split yields no empty last element, while the
         ' Length check keeps a lone "\" intact.
         If strPath.EndsWith(sep) And strPath.Length > 1 Then

@@ -99,7 +99,7 @@ Public Class Form1
 
         Dim backimg As Image
 
-        backimg = New Bitmap(Me.sFile)
+        backimg = New Bitmap(File.OpenRead(Me.sFile))
 
         PictureBox1.SizeMode = PictureBoxSizeMode.CenterImage
         PictureBox1.Image = backimg
