@@ -94,15 +94,15 @@ Public Class DirDialog
 
     Private Sub FindDir(ByVal node As DirNode, ByVal intDepth As Short, ByVal arrFolders() As String)
         ' The method recurses while folder names remain and selects the node once the depth
-        ' reaches the array length; at a level where no child's text matches, nothing further is
-        ' selected.
+        ' reaches the array length; names match ignoring case, as the device's file system does,
+        ' and at a level where no child's text matches, nothing further is selected.
         If intDepth < arrFolders.Length Then
             ' Expanding first makes BeforeExpand fill node.Nodes through ListDirs, so the loop
             ' sees real folders instead of the dummy.
             node.Expand()
             Dim subNode As DirNode
             For Each subNode In node.Nodes
-                If subNode.Text = arrFolders(intDepth) Then
+                If String.Equals(subNode.Text, arrFolders(intDepth), StringComparison.OrdinalIgnoreCase) Then
                     FindDir(subNode, CType(intDepth + 1, Int16), arrFolders)
                 End If
             Next
